@@ -1,7 +1,7 @@
 Namespace SoundSchemes
 'represents one application
 Public Class App
-    Inherits LocalizableNameBase
+    Implements LocalizableNameBase
 
     'the registry key's actual data
     Private _name As String = ""
@@ -63,7 +63,7 @@ Public Class App
     End Sub
 
     'the name of the key
-    Public Property Name() As String
+    Public Property Name() As String Implements NameBase.Name
         Get
             Return _name
         End Get
@@ -73,7 +73,7 @@ Public Class App
     End Property
 
     'it's display name (the text)
-    Public Property DisplayName() As String
+    Public Property DisplayName() As String Implements DisplayableNameBase.DisplayName
         Get
             Return _displayname
         End Get
@@ -83,7 +83,7 @@ Public Class App
     End Property
 
     'it's localized display name, pulled from the stringtable
-    Public Property LocalizedName() As String
+    Public Property LocalizedName() As String Implements LocalizableNameBase.LocalizedName
         Get
             Return _stringtable
         End Get

@@ -77,7 +77,7 @@ Namespace SoundSchemes
         End Sub
 
 
-        Public Property Name() As String
+        Public Property Name() As String Implements NameBase.Name
             Get
                 Return Me._name
             End Get
@@ -87,7 +87,7 @@ Namespace SoundSchemes
         End Property
 
         ' Gets or sets the default text.
-        Public Property DisplayName() As String
+        Public Property DisplayName() As String Implements DisplayableNameBase.DisplayName
             Get
                 Return Me._displayname
             End Get
@@ -99,7 +99,7 @@ Namespace SoundSchemes
         ''' <summary>
         ''' Gets or sets the stringtable path.
         ''' </summary>
-        Public Property LocalizedName() As String
+        Public Property LocalizedName() As String Implements LocalizableNameBase.LocalizedName
             Get
                 Return Me._stringtable
             End Get

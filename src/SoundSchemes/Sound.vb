@@ -45,7 +45,7 @@ Namespace SoundSchemes
         End Sub
 
 
-        Public Property Name() As String
+        Public Property Name() As String Implements NameBase.Name
             Get
                 Return Me._name
             End Get

@@ -78,7 +78,7 @@ Namespace SoundSchemes
             Next
         End Sub
 
-        Public Property Name() As String
+        Public Property Name() As String Implements NameBase.Name
             Get
                 Return Me._name
             End Get
@@ -87,7 +87,7 @@ Namespace SoundSchemes
             End Set
         End Property
 
-        Public Property DisplayName() As String
+        Public Property DisplayName() As String Implements DisplayableNameBase.DisplayName
             Get
                 Return Me._displayname
             End Get
