@@ -3,13 +3,13 @@
 ' Each test starts from an empty HKCU\AppEvents in the Mono registry of the temporary HOME
 ' that the README test command gives.
 Public Class ModelTests
-    Private Shared Sub SetValue(key As String, name As String, value As String)
+    Friend Shared Sub SetValue(key As String, name As String, value As String)
         Dim k As RegistryKey = Registry.CurrentUser.CreateSubKey("AppEvents\" & key)
         k.SetValue(name, value)
         k.Close()
     End Sub
 
-    Private Shared Sub Reset()
+    Friend Shared Sub Reset()
         Registry.CurrentUser.DeleteSubKeyTree("AppEvents", False)
         SetValue("Schemes", "", "Quiet")
         SetValue("Schemes\Names\Quiet", "", "Quiet Sounds")
