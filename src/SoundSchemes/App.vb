@@ -286,8 +286,11 @@ Public Class App
         ''' </summary>
         Public Sub ExportToREG(ByVal filename As String)
             Dim rw As New REGWriter(filename)
-            Me.ExportToREG(rw)
-            rw.Close()
+            Try
+                Me.ExportToREG(rw)
+            Finally
+                rw.Close()
+            End Try
         End Sub
 
 

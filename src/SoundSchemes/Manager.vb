@@ -67,9 +67,8 @@ Namespace SoundSchemes
 
         Sub Save()
             ' Everything under HKCU\AppEvents is removed and rebuilt from these collections, so
-            ' any value not loaded into them is lost. This overload of DeleteSubKeyTree throws
-            ' ArgumentException when AppEvents does not exist.
-            Registry.CurrentUser.DeleteSubKeyTree("AppEvents")
+            ' any value not loaded into them is lost. A missing AppEvents is not an error.
+            Registry.CurrentUser.DeleteSubKeyTree("AppEvents", False)
 
             Dim scheme As String
 
@@ -78,6 +77,7 @@ Namespace SoundSchemes
                 For Each category As App In _apps
                     category.Save(k)
                 Next
+                k.Close()
             End If
 
             scheme = ".current"
@@ -175,20 +175,22 @@ Namespace SoundSchemes
         ''' </summary>
         Public Sub ExportAll(ByVal filename As String)
             Dim rw As New REGWriter(filename)
-            Me._apps.ExportToREG(rw)
-            If (Me._current IsNot Nothing) Then
-                rw.WriteKey(RegistryHive.CurrentUser, "AppEvents\Schemes", _
-                            New String() {""}, _
-                            New RegistryValueKind() {RegistryValueKind.String}, _
-                            New Object() {Me._current.Name})
-                Me._current.ExportToREG(rw, asCurrent:=True)
-            End If
+            Try
+                Me._apps.ExportToREG(rw)
+                If (Me._current IsNot Nothing) Then
+                    rw.WriteKey(RegistryHive.CurrentUser, "AppEvents\Schemes", _
+                                New String() {""}, _
+                                New RegistryValueKind() {RegistryValueKind.String}, _
+                                New Object() {Me._current.Name})
+                    Me._current.ExportToREG(rw, asCurrent:=True)
+                End If
 
-            For Each scheme As SoundScheme In Me._schemes
-                scheme.ExportToREG(rw)
-            Next
-
-            rw.Close()
+                For Each scheme As SoundScheme In Me._schemes
+                    scheme.ExportToREG(rw)
+                Next
+            Finally
+                rw.Close()
+            End Try
         End Sub
 
     End Class

@@ -9,7 +9,7 @@ Namespace SoundSchemes
         Implements ICloneable
         Implements DisplayableNameBase
 
-        Private _apps As App.Collection
+        Private _apps As New App.Collection
         Private _name As String = ""
         Private _displayname As String = Nothing
         Private _sounds As New Sound.Collection
@@ -112,10 +112,11 @@ Namespace SoundSchemes
 
         ''' <summary>
         ''' Copies the name, the display name and an independent copy of every Sound. The category
-        ''' list is not carried over.
+        ''' list is shared, so the copy can be saved and exported.
         ''' </summary>
         Public Function Clone() As Object Implements System.ICloneable.Clone
             Dim ret As New SoundScheme(Me._name)
+            ret._apps = Me._apps
             ret.DisplayName = Me._displayname
             ret._sounds = DirectCast(Me._sounds.Clone(), Sound.Collection)
             Return ret
@@ -172,8 +173,11 @@ Namespace SoundSchemes
 
         Public Sub ExportToREG(ByVal filename As String)
             Dim writer As New REGWriter(filename)
-            Me.ExportToREG(writer)
-            writer.Close()
+            Try
+                Me.ExportToREG(writer)
+            Finally
+                writer.Close()
+            End Try
         End Sub
 
         ''' <summary>
@@ -190,8 +194,11 @@ Namespace SoundSchemes
             Next
 
             Dim writer As New REGWriter(filename)
-            Me.ExportToREG(writer, asCurrent:=False, apps:=windowsApps)
-            writer.Close()
+            Try
+                Me.ExportToREG(writer, asCurrent:=False, apps:=windowsApps)
+            Finally
+                writer.Close()
+            End Try
         End Sub
 
         Public Class Collection
@@ -276,7 +283,8 @@ Namespace SoundSchemes
             ''' Returns base when it is free. Otherwise it strips the trailing digits and counts up
             ''' from them, keeping their width as zero padding. Example: "Copy007" gives "Copy008"
             ''' and so on. "Copy" gives "Copy0", "Copy1" and so on. "Copy9" moves to "Copy10",
-            ''' because PadLeft never truncates.
+            ''' because PadLeft never truncates. A name of digits alone counts up from itself: "123"
+            ''' gives "124".
             ''' </summary>
             Public Function GetUniqueName(ByVal base As String) As String
                 If (Me.IsNameAvailable(base)) Then Return base
@@ -286,9 +294,9 @@ Namespace SoundSchemes
                 Dim padding As Integer = 0
                 Dim length As Integer = base.Length
                 Dim c As Char = CChar(base.Substring(length - 1))
-                While (c >= "0"c AndAlso c <= "9"c)
+                While (length > 0 AndAlso c >= "0"c AndAlso c <= "9"c)
                     length -= 1
-                    c = CChar(base.Substring(length - 1))
+                    If (length > 0) Then c = CChar(base.Substring(length - 1))
                 End While
 
                 ' If the digits exceed the Integer range, TryParse leaves number at 0 and counting
