@@ -33,12 +33,18 @@ Public Class JobTests
         Assert.Equal("%WINDIR%\c.wav", New Manager().CurrentScheme.Sounds("Navigating").Filename)
     End Sub
 
-    ' Job 3: a category is added under a unique name, renamed, saved; removing one takes its
-    ' sounds out of every scheme.
+    ' Job 3: a category is added under a unique name, renamed, saved (also where there was no
+    ' AppEvents yet); removing one takes its sounds out of every scheme.
     <Fact>
     Public Sub CategoryAddedRenamedAndRemoved()
-        ModelTests.Reset()
+        Registry.CurrentUser.DeleteSubKeyTree("AppEvents", False)
         Dim m As New Manager()
+        m.Categories.Add(New App("Game"))
+        m.Save()
+        Assert.NotNull(New Manager().Categories("game"))
+
+        ModelTests.Reset()
+        m = New Manager()
         Dim category As New App(m.Categories.GetUniqueName())
         Assert.Equal("0", category.Name)
         m.Categories.Add(category)
@@ -135,6 +141,8 @@ Public Class JobTests
         Assert.Contains("[hkey_current_user\appevents\schemes\names\quiet]" & Environment.NewLine & "@=""quiet sounds""", t)
         Assert.Contains(quiet, t)
         Assert.DoesNotContain(".current]", t)
+        DirectCast(m.CurrentScheme.Clone(), SoundScheme).ExportToREG(f)
+        Assert.Contains(quiet, IO.File.ReadAllText(f).ToLower())
 
         m.CurrentScheme.ExportWindowsSoundsToREG(f)
         t = IO.File.ReadAllText(f).ToLower()
