@@ -52,9 +52,10 @@ Public Class IconExtractor
                 If ipi.Width = ic.Width AndAlso ipi.Height = ic.Height Then
                     'possible match
                     m = True
+                    Dim icBitmap As Bitmap = ic.ToBitmap, ipiBitmap As Bitmap = ipi.ToBitmap
                     For x = 0 To ic.Width - 1
                         For y = 0 To ic.Height - 1
-                            If ic.ToBitmap.GetPixel(x, y).Equals(ipi.ToBitmap.GetPixel(x, y)) = False Then
+                            If icBitmap.GetPixel(x, y).Equals(ipiBitmap.GetPixel(x, y)) = False Then
                                 m = False
                                 Exit For
                             End If
@@ -63,13 +64,21 @@ Public Class IconExtractor
                             Exit For
                         End If
                     Next
+                    icBitmap.Dispose()
+                    ipiBitmap.Dispose()
 
                     If m = True Then
+                        For Each ipi In lrp
+                            ipi.Dispose()
+                        Next
                         WinAPI.DestroyIcon(ic.Handle)
                         Return i
                     End If
                 End If
 
+            Next
+            For Each ipi In lrp
+                ipi.Dispose()
             Next
         Next
 

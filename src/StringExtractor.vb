@@ -16,6 +16,8 @@ Public Class StringExtractor
         Dim p As IntPtr = Nothing
 
         [lib] = WinAPI.LoadLibraryEx(fn, 0, WinAPI.LoadLibExFlags.DONT_RESOLVE_DLL_REFERENCES Or WinAPI.LoadLibExFlags.LOAD_LIBRARY_AS_DATAFILE)
+        ' A handle of 0 would make LoadString read the program's own string table.
+        If [lib] = 0 Then Return Nothing
         ' With a buffer length of 0, LoadString stores a read-only pointer to the resource text in
         ' p and returns its length. The text has no terminator.
         num = WinAPI.LoadString([lib], n, p, 0)
