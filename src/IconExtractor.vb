@@ -34,10 +34,10 @@ Public Class IconExtractor
 
         Dim num As Integer = GetNumberOfIcons(f)
         Dim i As Integer
-        Dim lrp() As Icon
-        Dim ip As Integer
-        Dim ipi As Icon
-        Dim m As Boolean
+        Dim sizes() As Icon
+        Dim j As Integer
+        Dim candidate As Icon
+        Dim match As Boolean
 
         'compares the icons to make sure they actually are the same
         Dim x, y As Integer
@@ -45,31 +45,31 @@ Public Class IconExtractor
         ' Returns the first icon index that has an image with the same size and identical pixels,
         ' or -1 if none matches.
         For i = 0 To num - 1
-            lrp = ExtractAllSizes(f, i)
-            For ip = 0 To lrp.Length - 1
-                ipi = lrp(ip)
+            sizes = ExtractAllSizes(f, i)
+            For j = 0 To sizes.Length - 1
+                candidate = sizes(j)
                 'comparison for the guess
-                If ipi.Width = ic.Width AndAlso ipi.Height = ic.Height Then
+                If candidate.Width = ic.Width AndAlso candidate.Height = ic.Height Then
                     'possible match
-                    m = True
-                    Dim icBitmap As Bitmap = ic.ToBitmap, ipiBitmap As Bitmap = ipi.ToBitmap
+                    match = True
+                    Dim icBitmap As Bitmap = ic.ToBitmap, candidateBitmap As Bitmap = candidate.ToBitmap
                     For x = 0 To ic.Width - 1
                         For y = 0 To ic.Height - 1
-                            If icBitmap.GetPixel(x, y).Equals(ipiBitmap.GetPixel(x, y)) = False Then
-                                m = False
+                            If icBitmap.GetPixel(x, y).Equals(candidateBitmap.GetPixel(x, y)) = False Then
+                                match = False
                                 Exit For
                             End If
                         Next
-                        If m = False Then
+                        If match = False Then
                             Exit For
                         End If
                     Next
                     icBitmap.Dispose()
-                    ipiBitmap.Dispose()
+                    candidateBitmap.Dispose()
 
-                    If m = True Then
-                        For Each ipi In lrp
-                            ipi.Dispose()
+                    If match = True Then
+                        For Each candidate In sizes
+                            candidate.Dispose()
                         Next
                         WinAPI.DestroyIcon(ic.Handle)
                         Return i
@@ -77,8 +77,8 @@ Public Class IconExtractor
                 End If
 
             Next
-            For Each ipi In lrp
-                ipi.Dispose()
+            For Each candidate In sizes
+                candidate.Dispose()
             Next
         Next
 
@@ -93,12 +93,12 @@ Public Class IconExtractor
         ' Passing -1 to ExtractIconEx would return a count rather than an icon, so it is mapped to
         ' 1.
         If index = -1 Then index = 1
-        Dim hict(20) As Integer
+        Dim largeHandles(20) As Integer
         Dim num, i, x As Integer
-        Dim iciL(20) As Integer
+        Dim smallHandles(20) As Integer
 
         'Extract the icons
-        num = WinAPI.ExtractIconEx(f, index, hict(0), iciL(0), 1)
+        num = WinAPI.ExtractIconEx(f, index, largeHandles(0), smallHandles(0), 1)
 
         If num = 0 Then
             'Handle error
@@ -107,15 +107,14 @@ Public Class IconExtractor
 
         i = 0
         'count num of icons
-        Dim ichic
+        Dim handle As Integer
         ' Counting stops at the first zero handle, because only one icon per size is requested.
-        For Each ichic In hict
-            If ichic = 0 Then Exit For
+        For Each handle In largeHandles
+            If handle = 0 Then Exit For
             i += 1
         Next
-        Dim icili
-        For Each icili In iciL
-            If icili = 0 Then Exit For
+        For Each handle In smallHandles
+            If handle = 0 Then Exit For
             i += 1
         Next
 
@@ -126,7 +125,7 @@ Public Class IconExtractor
         Dim smallHandle As Integer
         ' Small icons come first, then large ones. Each is cloned before its handle is destroyed
         ' so the returned Icon does not depend on that handle.
-        For Each smallHandle In iciL
+        For Each smallHandle In smallHandles
             If smallHandle = 0 Then Exit For
             icons(x) = CType(Icon.FromHandle(New IntPtr(smallHandle)).Clone, Icon)
             WinAPI.DestroyIcon(smallHandle)
@@ -134,7 +133,7 @@ Public Class IconExtractor
         Next
 
         Dim largeHandle As Integer
-        For Each largeHandle In hict
+        For Each largeHandle In largeHandles
             If largeHandle = 0 Then Exit For
             icons(x) = CType(Icon.FromHandle(New IntPtr(largeHandle)).Clone, Icon)
             WinAPI.DestroyIcon(largeHandle)
@@ -177,13 +176,13 @@ Public Class IconExtractor
         ' Returns the requested size if present, otherwise the other size. The returned Icon wraps
         ' the raw handle, which is not destroyed here.
         If index = -1 Then index = 1
-        Dim hict(20) As IntPtr, num, i As Integer
-        Dim iciL(20) As IntPtr
-        Dim Icon As Icon
+        Dim largeHandles(20) As IntPtr, num, i As Integer
+        Dim smallHandles(20) As IntPtr
+        Dim result As Icon
         Dim j As Integer
 
         'Extract the icons
-        num = WinAPI.ExtractIconEx(f, index, hict(0), iciL(0), 1)
+        num = WinAPI.ExtractIconEx(f, index, largeHandles(0), smallHandles(0), 1)
 
         If num = 0 Then
             Return Nothing
@@ -194,35 +193,35 @@ Public Class IconExtractor
 
         If largeIcon Then
             'Get large icon
-            If hict(0).ToInt32 > 0 Then
-                Icon = Icon.FromHandle(hict(0))
+            If largeHandles(0).ToInt32 > 0 Then
+                result = Icon.FromHandle(largeHandles(0))
                 ' Starting index 1 makes the cleanup loops below skip the returned handle.
                 j = 1
             Else
-                Icon = Icon.FromHandle(iciL(0))
+                result = Icon.FromHandle(smallHandles(0))
                 i = 1
             End If
         Else
             'Get small icon
-            If iciL(0).ToInt32 > 0 Then
-                Icon = Icon.FromHandle(iciL(0))
+            If smallHandles(0).ToInt32 > 0 Then
+                result = Icon.FromHandle(smallHandles(0))
                 i = 1
             Else
-                Icon = Icon.FromHandle(hict(0))
+                result = Icon.FromHandle(largeHandles(0))
                 j = 1
             End If
         End If
 
-        For i = i To iciL.Length - 1
-            If iciL(i).ToInt32 <= 0 Then Exit For
-            WinAPI.DestroyIcon(iciL(i))
+        For i = i To smallHandles.Length - 1
+            If smallHandles(i).ToInt32 <= 0 Then Exit For
+            WinAPI.DestroyIcon(smallHandles(i))
         Next
 
-        For j = j To hict.Length - 1
-            If hict(j).ToInt32 <= 0 Then Exit For
-            WinAPI.DestroyIcon(hict(j))
+        For j = j To largeHandles.Length - 1
+            If largeHandles(j).ToInt32 <= 0 Then Exit For
+            WinAPI.DestroyIcon(largeHandles(j))
         Next
 
-        Return Icon
+        Return result
     End Function
 End Class
