@@ -34,19 +34,19 @@ Public Class StringExtractor
         Return result
     End Function
 
-    Public Shared Function ResolveString(ByVal x As String) As Object
+    Public Shared Function ResolveString(ByVal text As String) As String
         Dim sfilename As String, sid As Integer
 
         'no resolve needed
-        If Not x.StartsWith("@") OrElse x.IndexOf(",") = -1 Then Return x
+        If Not text.StartsWith("@") OrElse text.IndexOf(",") = -1 Then Return text
 
         Try
-            sfilename = x.Substring(1, x.IndexOf(",") - 1)
-            sid = CType(x.Substring(x.IndexOf(",") + 1), Integer)
+            sfilename = text.Substring(1, text.IndexOf(",") - 1)
+            sid = CType(text.Substring(text.IndexOf(",") + 1), Integer)
             If sid < 0 Then sid = -sid
             Return GetString(Environment.ExpandEnvironmentVariables(sfilename), sid)
         Catch e As Exception
-            Return x
+            Return text
         End Try
     End Function
 End Class

@@ -115,7 +115,7 @@ Namespace SoundSchemes
         ''' </summary>
         Public Overrides Function ToString() As String
             If (Me._stringtable IsNot Nothing AndAlso Me._stringtable <> "") Then
-                Dim resolved As String = CStr(StringExtractor.ResolveString(Me._stringtable))
+                Dim resolved As String = StringExtractor.ResolveString(Me._stringtable)
                 If (resolved IsNot Nothing) Then
                     Return resolved
                 End If
