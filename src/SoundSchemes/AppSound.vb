@@ -148,7 +148,7 @@ Namespace SoundSchemes
                 Get
                     For Each entry As AppSound In Me.List
                         If (entry.Name.ToLower() = key.ToLower()) Then
-                            Return DirectCast(entry, AppSound)
+                            Return entry
                         End If
                     Next
 

@@ -90,7 +90,7 @@ Namespace SoundSchemes
                 Get
                     For Each snd As Sound In Me.List
                         If (snd.Name.ToLower() = key.ToLower()) Then
-                            Return DirectCast(snd, Sound)
+                            Return snd
                         End If
                     Next
 

@@ -218,7 +218,7 @@ Namespace SoundSchemes
                     For Each scheme As SoundScheme In Me.List
                         If (scheme.Name.ToLower() = _
                             key.ToLower()) Then
-                            Return DirectCast(scheme, SoundScheme)
+                            Return scheme
                         End If
                     Next
 
