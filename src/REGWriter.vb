@@ -23,25 +23,25 @@ Public Class REGWriter
     ''' </summary>
     Public Sub WriteKey(ByVal hive As Microsoft.Win32.RegistryHive, ByVal key As String, ByVal names() As String, ByVal types() As Microsoft.Win32.RegistryValueKind, ByVal data() As Object)
 
-        Dim keys As String = Nothing
+        Dim root As String = Nothing
         Select Case hive
             Case Microsoft.Win32.RegistryHive.ClassesRoot
-                keys = Microsoft.Win32.Registry.ClassesRoot.Name
+                root = Microsoft.Win32.Registry.ClassesRoot.Name
             Case Microsoft.Win32.RegistryHive.CurrentConfig
-                keys = Microsoft.Win32.Registry.CurrentConfig.Name
+                root = Microsoft.Win32.Registry.CurrentConfig.Name
             Case Microsoft.Win32.RegistryHive.CurrentUser
-                keys = Microsoft.Win32.Registry.CurrentUser.Name
+                root = Microsoft.Win32.Registry.CurrentUser.Name
             Case Microsoft.Win32.RegistryHive.DynData
-                keys = Microsoft.Win32.Registry.DynData.Name
+                root = Microsoft.Win32.Registry.DynData.Name
             Case Microsoft.Win32.RegistryHive.LocalMachine
-                keys = Microsoft.Win32.Registry.LocalMachine.Name
+                root = Microsoft.Win32.Registry.LocalMachine.Name
             Case Microsoft.Win32.RegistryHive.PerformanceData
-                keys = Microsoft.Win32.Registry.PerformanceData.Name
+                root = Microsoft.Win32.Registry.PerformanceData.Name
             Case Microsoft.Win32.RegistryHive.Users
-                keys = Microsoft.Win32.Registry.Users.Name
+                root = Microsoft.Win32.Registry.Users.Name
         End Select
 
-        sw.WriteLine("[" & keys & "\" & key & "]")
+        sw.WriteLine("[" & root & "\" & key & "]")
 
         Dim i, j As Integer
         Dim s As String

@@ -234,16 +234,16 @@ Public Class App
 
                 Dim d As String = s.DisplayName
                 If d Is Nothing Then d = ""
-                Dim keys() As String
+                Dim names() As String
                 Dim valuetypes() As Microsoft.Win32.RegistryValueKind
                 Dim values() As Object
 
                 If (s.LocalizedName Is Nothing) OrElse (s.LocalizedName = "") Then
-                    keys = New String() {""}
+                    names = New String() {""}
                     valuetypes = New Microsoft.Win32.RegistryValueKind() {Microsoft.Win32.RegistryValueKind.String}
                     values = New Object() {d}
                 Else
-                    keys = New String() {"", "DispFileName"}
+                    names = New String() {"", "DispFileName"}
                     valuetypes = New Microsoft.Win32.RegistryValueKind() {Microsoft.Win32.RegistryValueKind.String, Microsoft.Win32.RegistryValueKind.ExpandString}
                     values = New Object() {d, s.LocalizedName}
                     If Not s.LocalizedName.Contains("%") Then
@@ -251,7 +251,7 @@ Public Class App
                     End If
                 End If
 
-                rw.WriteKey(Microsoft.Win32.RegistryHive.CurrentUser, "AppEvents\Schemes\Apps\" & s.Name, keys, valuetypes, values)
+                rw.WriteKey(Microsoft.Win32.RegistryHive.CurrentUser, "AppEvents\Schemes\Apps\" & s.Name, names, valuetypes, values)
 
                 Dim t As AppSound
                 For Each t In s.Sounds
@@ -259,11 +259,11 @@ Public Class App
                     d = t.DisplayName
                     If d Is Nothing Then d = ""
                     If (t.LocalizedName Is Nothing) OrElse (t.LocalizedName = "") Then
-                        keys = New String() {""}
+                        names = New String() {""}
                         valuetypes = New Microsoft.Win32.RegistryValueKind() {Microsoft.Win32.RegistryValueKind.String}
                         values = New Object() {d}
                     Else
-                        keys = New String() {"", "DispFileName"}
+                        names = New String() {"", "DispFileName"}
                         valuetypes = New Microsoft.Win32.RegistryValueKind() {Microsoft.Win32.RegistryValueKind.String, Microsoft.Win32.RegistryValueKind.ExpandString}
                         values = New Object() {d, t.LocalizedName}
                         If Not t.LocalizedName.Contains("%") Then
@@ -271,10 +271,10 @@ Public Class App
                         End If
                     End If
 
-                    rw.WriteKey(Microsoft.Win32.RegistryHive.CurrentUser, "AppEvents\Schemes\Apps\" & s.Name & "\" & t.Name, keys, valuetypes, values)
+                    rw.WriteKey(Microsoft.Win32.RegistryHive.CurrentUser, "AppEvents\Schemes\Apps\" & s.Name & "\" & t.Name, names, valuetypes, values)
                     ' Labels are keyed by sound name alone. If two apps share a sound name, the
                     ' label is written twice and the later entry wins on import.
-                    rw.WriteKey(Microsoft.Win32.RegistryHive.CurrentUser, "AppEvents\EventLabels\" & t.Name, keys, valuetypes, values)
+                    rw.WriteKey(Microsoft.Win32.RegistryHive.CurrentUser, "AppEvents\EventLabels\" & t.Name, names, valuetypes, values)
                 Next
 
             Next

@@ -90,8 +90,8 @@ Namespace SoundSchemes
 
             k = Registry.CurrentUser.CreateSubKey("AppEvents\Schemes\Names")
             If (k IsNot Nothing) Then
-                For Each scheme2 As SoundScheme In _schemes
-                    scheme2.Save(k)
+                For Each item As SoundScheme In _schemes
+                    item.Save(k)
                 Next
                 k.Close()
             End If
@@ -118,12 +118,12 @@ Namespace SoundSchemes
             End Set
         End Property
 
-        Public Sub RemoveAppEvent(ByVal category As App, ByVal apps As AppSound)
-            category.Sounds.Remove(apps)
+        Public Sub RemoveAppEvent(ByVal category As App, ByVal evt As AppSound)
+            category.Sounds.Remove(evt)
 
             For Each scheme As SoundScheme In _schemes
                 For Each snd As Sound In scheme.Sounds
-                    If (apps.Name.ToLower() = snd.Name.ToLower()) Then
+                    If (evt.Name.ToLower() = snd.Name.ToLower()) Then
                         scheme.Sounds.Remove(snd)
                         ' Leaving the loop is required, because removing from the collection while
                         ' For Each enumerates it throws on the next step. Only the first sound
