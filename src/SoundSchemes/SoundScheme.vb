@@ -150,7 +150,6 @@ Namespace SoundSchemes
                     If (snd.Filename = "") Then Continue For
 
                     text = snd.Filename
-                    If (text Is Nothing) Then text = ""
 
                     Dim scheme As String = Me._name
                     If (asCurrent) Then scheme = ".current"
